@@ -1,0 +1,212 @@
+Imports System.Net.Sockets
+
+''' <summary>
+''' Shared settings, plus startup and shutdown of the bundled MySQL and Apache servers. Every path
+''' is built under getSharedDataPath.
+''' </summary>
+Public Class GlobalMemory
+    Public Shared mysql_pid As Integer
+    Public Shared apache_pid As Integer
+
+    Public Shared login_user As String = ""
+    Public Shared login_password As String = ""
+    Public Shared http_server_name As String = "localhost"
+    ''' <summary>
+    ''' Both ports are written into the config files by initConfigFile, so any change to them must
+    ''' happen before that call.
+    ''' </summary>
+    Public Shared http_server_port As Integer = 80
+    Public Shared mysql_server_port As Integer = 3306
+
+    Public Shared Function getSharedDataPath() As String
+        ' The result ends with a backslash, so callers append relative paths directly.
+        Return Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) + "\Church Software\"
+    End Function
+    Public Shared Sub doInit()
+        ' startup DB
+        mysql_pid = Shell(getSharedDataPath() + "Church Info\mysql\bin\mysqld-nt.exe", AppWinStyle.Hide)
+        ' startup httpd
+        apache_pid = Shell(getSharedDataPath() + "Church Info\apache2\bin\httpd.exe", AppWinStyle.Hide)
+        ' The fixed two-second wait lets a server that fails at once exit before the checks below.
+        System.Threading.Thread.Sleep(2000)
+        ' check if they were all started
+        Try
+            ' GetProcessById throws if no process has this id. -1 then marks the server as failed.
+            Dim myProcess As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessById(mysql_pid)
+        Catch ex As Exception
+            mysql_pid = -1
+        End Try
+        Try
+            Dim myProcess As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessById(apache_pid)
+        Catch ex As Exception
+            apache_pid = -1
+        End Try
+
+        Dim sError As String
+        sError = ""
+        If mysql_pid = -1 Then
+            sError = "Unable to start: mysql"
+        End If
+        ' If both servers fail, the message reads "Unable to start: mysql, apache. Program will
+        ' exit now!"
+        If apache_pid = -1 Then
+            If sError = "" Then
+                sError = "Unable to start: apache"
+            Else
+                sError += ", apache"
+            End If
+        End If
+
+        ' error checking!
+        If sError <> "" Then
+            sError += ". Program will exit now!"
+            MsgBox(sError, MsgBoxStyle.Critical, "Error!")
+
+            Application.Exit()
+        End If
+
+    End Sub
+    ''' <summary>
+    ''' First asks MySQL to shut down, then kills any httpd or mysqld-nt processes still running
+    ''' from the bundled paths.
+    ''' </summary>
+    Public Shared Sub doClean()
+        ' shutdown mysql!
+        Shell(getSharedDataPath() + "Church Info\mysql\bin\mysqladmin.exe -u root shutdown", AppWinStyle.Hide)
+
+        Dim aProcesses1() As System.Diagnostics.Process = _
+          System.Diagnostics.Process.GetProcessesByName("httpd")
+        Dim intCntr As Integer
+        For intCntr = 0 To aProcesses1.Length - 1
+            ' Only processes whose executable path matches the bundled one are killed, so other
+            ' httpd processes keep running.
+            If aProcesses1(intCntr).MainModule.FileName.Equals(getSharedDataPath() + "Church Info\apache2\bin\httpd.exe") Then
+                aProcesses1(intCntr).Kill()
+            End If
+        Next intCntr
+
+
+        Dim aProcesses2() As System.Diagnostics.Process = _
+          System.Diagnostics.Process.GetProcessesByName("mysqld-nt")
+        Dim mysqlCntr As Integer
+        For mysqlCntr = 0 To aProcesses2.Length - 1
+            If aProcesses2(mysqlCntr).MainModule.FileName.Equals(getSharedDataPath() + "Church Info\mysql\bin\mysqld-nt.exe") Then
+                aProcesses2(mysqlCntr).Kill()
+            End If
+        Next mysqlCntr
+
+    End Sub
+
+
+    Public Shared Sub initXULRunner()
+        Skybound.Gecko.Xpcom.Initialize(GlobalMemory.getSharedDataPath() + "xulrunner")
+        Skybound.Gecko.Xpcom.ProfileDirectory = GlobalMemory.getSharedDataPath() + "xulrunner/profile"
+    End Sub
+
+    ''' <summary>
+    ''' Each config file is rebuilt from its ".smarty" template on every start, so manual edits to
+    ''' my.ini, httpd.conf or php.ini are overwritten.
+    ''' </summary>
+    Public Shared Sub initConfigFile()
+        ' set up mysql config file
+        Dim mysql_my_ini As String = getSharedDataPath() + "Church Info\mysql\my.ini"
+        Dim mysql_sr As System.IO.StreamReader
+        mysql_sr = New System.IO.StreamReader(mysql_my_ini + ".smarty")
+        Dim mysql_str As String
+        mysql_str = mysql_sr.ReadToEnd
+        mysql_sr.Close()
+
+        ' MySQL and Apache get the path with forward slashes, for example "\" becomes "/". PHP
+        ' gets the native backslash path through @PATH_WS@.
+        mysql_str = mysql_str.Replace("@PATH_LS@", getSharedDataPath.Replace("\", "/"))
+        mysql_str = mysql_str.Replace("@MYSQL_PORT@", mysql_server_port.ToString)
+
+        Dim mysql_sw As System.IO.StreamWriter
+        mysql_sw = New System.IO.StreamWriter(mysql_my_ini)
+
+        mysql_sw.Write(mysql_str)
+        mysql_sw.Close()
+
+
+        ' set up apache config file
+        Dim httpd_conf As String = getSharedDataPath() + "Church Info\apache2\conf\httpd.conf"
+        Dim httpdsr As System.IO.StreamReader
+        httpdsr = New System.IO.StreamReader(httpd_conf + ".smarty")
+        Dim [cstr] As String
+        [cstr] = httpdsr.ReadToEnd
+        httpdsr.Close()
+
+        [cstr] = [cstr].Replace("@PATH_LS@", getSharedDataPath.Replace("\", "/"))
+        [cstr] = [cstr].Replace("@HTTP_PORT@", http_server_port.ToString)
+
+        Dim httpsw As System.IO.StreamWriter
+        httpsw = New System.IO.StreamWriter(httpd_conf)
+
+        httpsw.Write([cstr])
+        httpsw.Close()
+
+        ' set up php config file
+        Dim php_ini As String = getSharedDataPath() + "Church Info\php5\php.ini"
+        Dim phpsr As System.IO.StreamReader
+        phpsr = New System.IO.StreamReader(php_ini + ".smarty")
+        Dim pstr As String
+        pstr = phpsr.ReadToEnd
+        phpsr.Close()
+
+        pstr = pstr.Replace("@PATH_WS@", getSharedDataPath())
+
+        Dim phpsw As System.IO.StreamWriter
+        phpsw = New System.IO.StreamWriter(php_ini)
+
+        phpsw.Write(pstr)
+        phpsw.Close()
+
+    End Sub
+
+    Public Shared Sub setHttpPort()
+        Dim port_start As Integer = 8080
+        ' Takes the first port from 8080 to 8100 that refuses a connection. If none refuses,
+        ' http_server_port keeps its earlier value.
+        For port_start = 8080 To 8100
+            Try
+                Dim client As New TcpClient("127.0.0.1", port_start)
+                ' if we got this far, port is in use, try next one
+                client.Close()
+                Continue For
+            Catch err As SocketException
+                If err.ErrorCode = 10061 Then
+                    ' errorcode: 10061, Connection refused, no listening process, port available
+                    GlobalMemory.http_server_port = port_start
+                    Exit For
+                Else
+                    ' any other socket error, try next one
+                    Continue For
+                End If
+            End Try
+        Next
+    End Sub
+    Public Shared Sub setMysqlPort()
+        Dim port_start As Integer = 3306
+        ' Same search over ports 3306 to 3326. If none refuses, mysql_server_port is left
+        ' unchanged.
+        For port_start = 3306 To 3326
+            Try
+                Dim client As New TcpClient("127.0.0.1", port_start)
+                ' if we got this far, port is in use, try next one
+                client.Close()
+                Continue For
+            Catch err As SocketException
+                If err.ErrorCode = 10061 Then
+                    ' errorcode: 10061, Connection refused, no listening process, port available
+                    GlobalMemory.mysql_server_port = port_start
+                    Exit For
+                Else
+                    ' any other socket error, try next one
+                    Continue For
+                End If
+            End Try
+        Next
+    End Sub
+
+
+End Class
