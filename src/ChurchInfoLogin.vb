@@ -35,20 +35,7 @@ Public Class ChurchInfoLogin
         GlobalMemory.login_user = Me.UsernameTextBox.Text
         GlobalMemory.login_password = Me.PasswordTextBox.Text
 
-        Dim postData As Byte()
-        ' Both values are percent-escaped so that an "&" or "=" in a value cannot split the form
-        ' fields. For example, "a&b" is sent as "a%26b". The escaped text is plain ASCII.
-        postData = Encoding.ASCII.GetBytes("User=" + Uri.EscapeDataString(GlobalMemory.login_user) + "&Password=" + Uri.EscapeDataString(GlobalMemory.login_password))
-
-        Dim additionalHeaders As String
-        additionalHeaders = "Content-Type: application/x-www-form-urlencoded" + vbCrLf + _
-            "Content-Length: " + postData.Length.ToString() + vbCrLf
-
-
-        Me.GeckoWebBrowser1.Navigate("http://" + GlobalMemory.http_server_name + ":" + GlobalMemory.http_server_port.ToString() + "/churchinfo/Default.php", _
-                GeckoLoadFlags.None, Nothing, postData, _
-                additionalHeaders)
-
+        GlobalMemory.postLogin(Me.GeckoWebBrowser1)
     End Sub
     Private Sub Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click
         Me.Close()

@@ -163,6 +163,26 @@ Public Class GlobalMemory
 
     End Sub
 
+    ''' <summary>
+    ''' Posts login_user and login_password to the web application's Default.php in the given
+    ''' browser. The login form and MainWindow both log in through it.
+    ''' </summary>
+    Public Shared Sub postLogin(ByVal browser As GeckoWebBrowser)
+        Dim postData As Byte()
+        ' Both values are percent-escaped so that an "&" or "=" in a value cannot split the form
+        ' fields. For example, "a&b" is sent as "a%26b". The escaped text is plain ASCII.
+        postData = Encoding.ASCII.GetBytes("User=" + Uri.EscapeDataString(GlobalMemory.login_user) + "&Password=" + Uri.EscapeDataString(GlobalMemory.login_password))
+
+        Dim additionalHeaders As String
+        additionalHeaders = "Content-Type: application/x-www-form-urlencoded" + vbCrLf + _
+            "Content-Length: " + postData.Length.ToString() + vbCrLf
+
+
+        browser.Navigate("http://" + GlobalMemory.http_server_name + ":" + GlobalMemory.http_server_port.ToString() + "/churchinfo/Default.php", _
+                GeckoLoadFlags.None, Nothing, postData, _
+                additionalHeaders)
+    End Sub
+
     Public Shared Sub setHttpPort()
         Dim port_start As Integer = 8080
         ' Takes the first port from 8080 to 8100 that refuses a connection. If none refuses,
