@@ -3,6 +3,9 @@
 ''' stubs/install.sh lays out.
 ''' </summary>
 Public Class LauncherTests
+    Implements IDisposable
+
+    Private login As ChurchInfoLogin
 
     Private Shared Function Refuses(ByVal port As Integer) As Boolean
         Try
@@ -29,28 +32,31 @@ Public Class LauncherTests
     ''' <summary>
     ''' Starts the program as MyApplication does: ports first, then the login form, shown.
     ''' </summary>
-    Private Shared Function Start() As ChurchInfoLogin
+    Private Sub Start()
         GlobalMemory.setHttpPort()
         GlobalMemory.setMysqlPort()
-        Dim login As ChurchInfoLogin = Global.ChurchInfo.My.MyProject.Forms.ChurchInfoLogin
+        login = Global.ChurchInfo.My.MyProject.Forms.ChurchInfoLogin
         login.Show()
         Application.DoEvents()
-        Return login
-    End Function
+    End Sub
 
     ''' <summary>
-    ''' Closes the form and waits until MariaDB's port closes, so the next start can take its data.
-    ''' Apache would only end with the test run, so it is stopped here, as doClean does on Windows.
+    ''' Closes what a test left open and waits until MariaDB's port closes, so the next start can
+    ''' take its data. Apache would only end with the test run, so it is stopped here, as doClean
+    ''' does on Windows.
     ''' </summary>
-    Private Shared Sub Close(ByVal window As Form)
-        window.Close()
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If login Is Nothing Then Return
+        For Each window As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If Not window.IsDisposed Then window.Close()
+        Next
         WaitFor(Function() Refuses(GlobalMemory.mysql_server_port))
         Dim apache As String = File.ReadAllText(GlobalMemory.getSharedDataPath() + "Church Info\apache2\logs\httpd.pid")
         Diagnostics.Process.Start("kill", apache.Trim()).WaitForExit()
         WaitFor(Function() Refuses(GlobalMemory.http_server_port))
     End Sub
 
-    Private Shared Sub Submit(ByVal login As ChurchInfoLogin, ByVal user As String, ByVal password As String)
+    Private Sub Submit(ByVal user As String, ByVal password As String)
         login.UsernameTextBox.Text = user
         login.PasswordTextBox.Text = password
         login.OK.PerformClick()
@@ -74,7 +80,7 @@ Public Class LauncherTests
 
     <Fact>
     Public Sub StartWritesTheConfigFilesAndStartsBothServers()
-        Dim login As ChurchInfoLogin = Start()
+        Start()
         Dim folder As String = GlobalMemory.getSharedDataPath() + "Church Info\"
         Assert.True(login.Visible)
         Assert.Contains("port=" & GlobalMemory.mysql_server_port, File.ReadAllText(folder + "mysql\my.ini"))
@@ -82,47 +88,50 @@ Public Class LauncherTests
         Assert.DoesNotContain("@PATH_WS@", File.ReadAllText(folder + "php5\php.ini"))
         Assert.False(Refuses(GlobalMemory.mysql_server_port))
         Assert.False(Refuses(GlobalMemory.http_server_port))
-        Close(login)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheLoginFormShutsMariaDbDown()
+        Start()
+        login.Close()
+        WaitFor(Function() Refuses(GlobalMemory.mysql_server_port))
     End Sub
 
     <Fact>
     Public Sub LoginOpensTheMainWindowOnTheMenu()
-        Dim login As ChurchInfoLogin = Start()
-        Submit(login, "clerk", "clerk-pass")
+        Start()
+        Submit("clerk", "clerk-pass")
         Dim main As MainWindow = Global.ChurchInfo.My.MyProject.Forms.MainWindow
         WaitFor(Function() main.Visible AndAlso main.GeckoWebBrowser1.Url.AbsolutePath.EndsWith("/churchinfo/Menu.php"))
         Assert.False(login.Visible)
-        Close(main)
+        main.Close()
         Assert.True(login.IsDisposed)
     End Sub
 
     <Fact>
     Public Sub FirstLoginOfTheAdministratorLandsOnThePasswordChange()
-        Dim login As ChurchInfoLogin = Start()
-        Submit(login, "admin", "first-start")
+        Start()
+        Submit("admin", "first-start")
         WaitFor(Function() Not login.Visible)
-        Close(login)
     End Sub
 
     <Fact>
     Public Sub WrongPasswordIsRefused()
-        Dim login As ChurchInfoLogin = Start()
-        Submit(login, "clerk", "wrong")
+        Start()
+        Submit("clerk", "wrong")
         WaitFor(Function() login.OK.Enabled)
         Assert.Equal("Invalid login/password", login.StatusBar.Text)
         Assert.Equal("", login.UsernameTextBox.Text & login.PasswordTextBox.Text)
         Assert.True(login.UsernameTextBox.Enabled AndAlso login.PasswordTextBox.Enabled)
-        Close(login)
     End Sub
 
     <Fact>
     Public Sub AnyOtherLandingPageIsAnError()
-        Dim login As ChurchInfoLogin = Start()
-        Submit(login, "newcomer", "newcomer-pass")
+        Start()
+        Submit("newcomer", "newcomer-pass")
         WaitFor(Function() login.OK.Enabled)
         Assert.Equal("Error starting application!", login.StatusBar.Text)
         Assert.True(login.Visible)
-        Close(login)
     End Sub
 
 End Class
