@@ -15,5 +15,6 @@ if [ ! -d "$dest/mysql/data" ]; then
     mariadb-install-db --user=mysql --datadir="$data" --auth-root-authentication-method=normal >/dev/null
     mariadbd --no-defaults --bootstrap --user=mysql --datadir="$data" < stubs/churchinfo.sql
     mv "$data" "$dest/mysql/data"
+    rmdir "$(dirname "$data")"
     install -d -o mysql "$dest/mysql/run"
 fi

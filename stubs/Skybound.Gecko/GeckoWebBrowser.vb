@@ -56,16 +56,15 @@ Namespace Skybound.Gecko
         Public Sub Navigate(ByVal url As String, ByVal loadFlags As GeckoLoadFlags, ByVal referrer As String, _
                 ByVal postData As Byte(), ByVal headers As String)
             If Not IsHandleCreated Then CreateHandle()
-            ThreadPool.QueueUserWorkItem(Sub(state) Load(url, referrer, postData, headers))
+            ThreadPool.QueueUserWorkItem(Sub(state) Load(url, postData, headers))
         End Sub
 
-        Private Sub Load(ByVal url As String, ByVal referrer As String, ByVal postData As Byte(), ByVal headers As String)
+        Private Sub Load(ByVal url As String, ByVal postData As Byte(), ByVal headers As String)
             Dim landed As Uri
             Dim text As String
             Try
                 Dim request As HttpWebRequest = CType(WebRequest.Create(url), HttpWebRequest)
                 request.CookieContainer = cookies
-                If referrer IsNot Nothing Then request.Referer = referrer
                 For Each line As String In If(headers, "").Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
                     Dim name As String = line.Substring(0, line.IndexOf(":"c)).Trim()
                     Dim value As String = line.Substring(line.IndexOf(":"c) + 1).Trim()
