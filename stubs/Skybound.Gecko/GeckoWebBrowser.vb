@@ -66,8 +66,9 @@ Namespace Skybound.Gecko
                 Dim request As HttpWebRequest = CType(WebRequest.Create(url), HttpWebRequest)
                 request.CookieContainer = cookies
                 For Each line As String In If(headers, "").Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
-                    Dim name As String = line.Substring(0, line.IndexOf(":"c)).Trim()
-                    Dim value As String = line.Substring(line.IndexOf(":"c) + 1).Trim()
+                    Dim colon As Integer = line.IndexOf(":"c)
+                    Dim name As String = line.Substring(0, colon).Trim()
+                    Dim value As String = line.Substring(colon + 1).Trim()
                     Select Case name.ToLowerInvariant()
                         Case "content-type" : request.ContentType = value
                         Case "content-length" : request.ContentLength = CLng(value)
