@@ -24,9 +24,9 @@ Public Class GlobalMemory
     End Function
     Public Shared Sub doInit()
         ' startup DB
-        mysql_pid = Shell(getSharedDataPath() + "Church Info\mysql\bin\mysqld-nt.exe", AppWinStyle.Hide)
+        mysql_pid = Shell("""" + getSharedDataPath() + "Church Info\mysql\bin\mysqld-nt.exe""", AppWinStyle.Hide)
         ' startup httpd
-        apache_pid = Shell(getSharedDataPath() + "Church Info\apache2\bin\httpd.exe", AppWinStyle.Hide)
+        apache_pid = Shell("""" + getSharedDataPath() + "Church Info\apache2\bin\httpd.exe""", AppWinStyle.Hide)
         ' The fixed two-second wait lets a server that fails at once exit before the checks below.
         System.Threading.Thread.Sleep(2000)
         ' check if they were all started
@@ -72,7 +72,7 @@ Public Class GlobalMemory
     ''' </summary>
     Public Shared Sub doClean()
         ' shutdown mysql!
-        Shell(getSharedDataPath() + "Church Info\mysql\bin\mysqladmin.exe -u root shutdown", AppWinStyle.Hide)
+        Shell("""" + getSharedDataPath() + "Church Info\mysql\bin\mysqladmin.exe"" -u root shutdown", AppWinStyle.Hide)
 
         Dim aProcesses1() As System.Diagnostics.Process = _
           System.Diagnostics.Process.GetProcessesByName("httpd")
