@@ -67,12 +67,12 @@ Public Class GlobalMemory
 
     End Sub
     ''' <summary>
-    ''' First asks MySQL to shut down, then kills any httpd or mysqld-nt processes still running
+    ''' First waits for MySQL to shut down, then kills any httpd or mysqld-nt processes still running
     ''' from the bundled paths.
     ''' </summary>
     Public Shared Sub doClean()
         ' shutdown mysql!
-        Shell("""" + getSharedDataPath() + "Church Info\mysql\bin\mysqladmin.exe"" -u root shutdown", AppWinStyle.Hide)
+        Shell("""" + getSharedDataPath() + "Church Info\mysql\bin\mysqladmin.exe"" -u root shutdown", AppWinStyle.Hide, True)
 
         Dim aProcesses1() As System.Diagnostics.Process = _
           System.Diagnostics.Process.GetProcessesByName("httpd")

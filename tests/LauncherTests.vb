@@ -94,7 +94,7 @@ Public Class LauncherTests
     Public Sub ClosingTheLoginFormShutsMariaDbDown()
         Start()
         login.Close()
-        WaitFor(Function() Refuses(GlobalMemory.mysql_server_port))
+        Assert.True(Diagnostics.Process.GetProcessById(GlobalMemory.mysql_pid).HasExited)
     End Sub
 
     <Fact>
