@@ -79,10 +79,14 @@ Public Class GlobalMemory
         Dim intCntr As Integer
         For intCntr = 0 To aProcesses1.Length - 1
             ' Only processes whose executable path matches the bundled one are killed, so other
-            ' httpd processes keep running.
-            If aProcesses1(intCntr).MainModule.FileName.Equals(getSharedDataPath() + "Church Info\apache2\bin\httpd.exe") Then
-                aProcesses1(intCntr).Kill()
-            End If
+            ' httpd processes keep running. A process of another account, whose path is denied, is
+            ' skipped.
+            Try
+                If aProcesses1(intCntr).MainModule.FileName.Equals(getSharedDataPath() + "Church Info\apache2\bin\httpd.exe") Then
+                    aProcesses1(intCntr).Kill()
+                End If
+            Catch ex As System.ComponentModel.Win32Exception
+            End Try
         Next intCntr
 
 
@@ -90,9 +94,12 @@ Public Class GlobalMemory
           System.Diagnostics.Process.GetProcessesByName("mysqld-nt")
         Dim mysqlCntr As Integer
         For mysqlCntr = 0 To aProcesses2.Length - 1
-            If aProcesses2(mysqlCntr).MainModule.FileName.Equals(getSharedDataPath() + "Church Info\mysql\bin\mysqld-nt.exe") Then
-                aProcesses2(mysqlCntr).Kill()
-            End If
+            Try
+                If aProcesses2(mysqlCntr).MainModule.FileName.Equals(getSharedDataPath() + "Church Info\mysql\bin\mysqld-nt.exe") Then
+                    aProcesses2(mysqlCntr).Kill()
+                End If
+            Catch ex As System.ComponentModel.Win32Exception
+            End Try
         Next mysqlCntr
 
     End Sub
