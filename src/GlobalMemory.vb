@@ -139,33 +139,33 @@ Public Class GlobalMemory
         Dim httpd_conf As String = getSharedDataPath() + "Church Info\apache2\conf\httpd.conf"
         Dim httpdsr As System.IO.StreamReader
         httpdsr = New System.IO.StreamReader(httpd_conf + ".smarty")
-        Dim [cstr] As String
-        [cstr] = httpdsr.ReadToEnd
+        Dim httpd_str As String
+        httpd_str = httpdsr.ReadToEnd
         httpdsr.Close()
 
-        [cstr] = [cstr].Replace("@PATH_LS@", getSharedDataPath.Replace("\", "/"))
-        [cstr] = [cstr].Replace("@HTTP_PORT@", http_server_port.ToString)
+        httpd_str = httpd_str.Replace("@PATH_LS@", getSharedDataPath.Replace("\", "/"))
+        httpd_str = httpd_str.Replace("@HTTP_PORT@", http_server_port.ToString)
 
         Dim httpsw As System.IO.StreamWriter
         httpsw = New System.IO.StreamWriter(httpd_conf)
 
-        httpsw.Write([cstr])
+        httpsw.Write(httpd_str)
         httpsw.Close()
 
         ' set up php config file
         Dim php_ini As String = getSharedDataPath() + "Church Info\php5\php.ini"
         Dim phpsr As System.IO.StreamReader
         phpsr = New System.IO.StreamReader(php_ini + ".smarty")
-        Dim pstr As String
-        pstr = phpsr.ReadToEnd
+        Dim php_str As String
+        php_str = phpsr.ReadToEnd
         phpsr.Close()
 
-        pstr = pstr.Replace("@PATH_WS@", getSharedDataPath())
+        php_str = php_str.Replace("@PATH_WS@", getSharedDataPath())
 
         Dim phpsw As System.IO.StreamWriter
         phpsw = New System.IO.StreamWriter(php_ini)
 
-        phpsw.Write(pstr)
+        phpsw.Write(php_str)
         phpsw.Close()
 
     End Sub
