@@ -201,8 +201,8 @@ Public Class GlobalMemory
                 client.Close()
                 Continue For
             Catch err As SocketException
-                If err.ErrorCode = 10061 Then
-                    ' errorcode: 10061, Connection refused, no listening process, port available
+                If err.SocketErrorCode = SocketError.ConnectionRefused Then
+                    ' Connection refused, no listening process, port available
                     GlobalMemory.http_server_port = port_start
                     Exit For
                 Else
@@ -223,8 +223,8 @@ Public Class GlobalMemory
                 client.Close()
                 Continue For
             Catch err As SocketException
-                If err.ErrorCode = 10061 Then
-                    ' errorcode: 10061, Connection refused, no listening process, port available
+                If err.SocketErrorCode = SocketError.ConnectionRefused Then
+                    ' Connection refused, no listening process, port available
                     GlobalMemory.mysql_server_port = port_start
                     Exit For
                 Else
