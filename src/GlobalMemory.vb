@@ -32,12 +32,12 @@ Public Class GlobalMemory
         ' check if they were all started
         Try
             ' GetProcessById throws if no process has this id. -1 then marks the server as failed.
-            Dim myProcess As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessById(mysql_pid)
+            System.Diagnostics.Process.GetProcessById(mysql_pid)
         Catch ex As Exception
             mysql_pid = -1
         End Try
         Try
-            Dim myProcess As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessById(apache_pid)
+            System.Diagnostics.Process.GetProcessById(apache_pid)
         Catch ex As Exception
             apache_pid = -1
         End Try
