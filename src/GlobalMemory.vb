@@ -74,29 +74,29 @@ Public Class GlobalMemory
         ' shutdown mysql!
         Shell("""" + getSharedDataPath() + "Church Info\mysql\bin\mysqladmin.exe"" -u root shutdown", AppWinStyle.Hide, True)
 
-        Dim aProcesses1() As System.Diagnostics.Process = _
+        Dim httpdProcesses() As System.Diagnostics.Process = _
           System.Diagnostics.Process.GetProcessesByName("httpd")
-        Dim intCntr As Integer
-        For intCntr = 0 To aProcesses1.Length - 1
+        Dim httpdCntr As Integer
+        For httpdCntr = 0 To httpdProcesses.Length - 1
             ' Only processes whose executable path matches the bundled one are killed, so other
             ' httpd processes keep running. A process of another account, whose path is denied, is
             ' skipped.
             Try
-                If aProcesses1(intCntr).MainModule.FileName.Equals(getSharedDataPath() + "Church Info\apache2\bin\httpd.exe") Then
-                    aProcesses1(intCntr).Kill()
+                If httpdProcesses(httpdCntr).MainModule.FileName.Equals(getSharedDataPath() + "Church Info\apache2\bin\httpd.exe") Then
+                    httpdProcesses(httpdCntr).Kill()
                 End If
             Catch ex As System.ComponentModel.Win32Exception
             End Try
-        Next intCntr
+        Next httpdCntr
 
 
-        Dim aProcesses2() As System.Diagnostics.Process = _
+        Dim mysqlProcesses() As System.Diagnostics.Process = _
           System.Diagnostics.Process.GetProcessesByName("mysqld-nt")
         Dim mysqlCntr As Integer
-        For mysqlCntr = 0 To aProcesses2.Length - 1
+        For mysqlCntr = 0 To mysqlProcesses.Length - 1
             Try
-                If aProcesses2(mysqlCntr).MainModule.FileName.Equals(getSharedDataPath() + "Church Info\mysql\bin\mysqld-nt.exe") Then
-                    aProcesses2(mysqlCntr).Kill()
+                If mysqlProcesses(mysqlCntr).MainModule.FileName.Equals(getSharedDataPath() + "Church Info\mysql\bin\mysqld-nt.exe") Then
+                    mysqlProcesses(mysqlCntr).Kill()
                 End If
             Catch ex As System.ComponentModel.Win32Exception
             End Try
